@@ -13,8 +13,8 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 		private IWindowsFormsEditorService ed;
 
 		/// <summary>
-		/// Opens the image drop-down, then writes the picked index straight onto the Item. The
-		/// value returned is always the value passed in.
+		/// Opens the image drop-down, then writes the picked index straight onto the Item and
+		/// returns it, so a host that sets the returned value keeps the pick.
 		/// </summary>
 		public override object EditValue(ITypeDescriptorContext context, IServiceProvider provider, object value)
 		{
@@ -38,12 +38,14 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 					catch (Exception)
 					{
 					}
-					// The height starts tiny; the drop-down resizes itself on its first paint.
-					imageListDropDown.Height = 1;
+					// The height fits every image row plus the "(None)" row before the host sizes its
+					// drop-down to it; with no image list it stays tiny.
+					imageListDropDown.Height = imageListDropDown.ImageList == null ? 1 : 18 * imageListDropDown.ImageList.Images.Count + 18;
 					ed.DropDownControl(imageListDropDown);
 					// Without a pick, iIndex keeps its starting value, so closing with no choice
 					// leaves the index unchanged.
 					item.ImageIndex = iIndex;
+					value = iIndex;
 				}
 			}
 			return value;

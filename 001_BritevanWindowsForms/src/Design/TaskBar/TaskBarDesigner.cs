@@ -20,11 +20,11 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 			System.Drawing.Point point = new System.Drawing.Point(m.LParam.ToInt32());
 			// The message kind is found by searching the message's ToString text rather than its
 			// Msg code.
-			if (m.ToString().IndexOf("(WM_LBUTTONDOWN)") != 0)
+			if (m.ToString().IndexOf("(WM_LBUTTONDOWN)") != -1)
 			{
 				member.ItemClicked(new System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, point.X, point.Y, 0));
 			}
-			else if (((m.ToString().IndexOf("(WM_LBUTTONUP)") == 0)) && ((m.ToString().IndexOf("(WM_MOUSEMOVE") != 0)))
+			else if (((m.ToString().IndexOf("(WM_LBUTTONUP)") == -1)) && ((m.ToString().IndexOf("(WM_MOUSEMOVE") != -1)))
 			{
 				member.ItemMouseMove(new System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, point.X, point.Y, 0));
 				base.WndProc(ref m);

@@ -6,7 +6,7 @@ using Britevan.Windows.Forms.Design.TaskBar;
 
 namespace Britevan.Windows.Forms.Objects.TaskBar
 {
-	[DefaultProperty("Text"), Serializable, ToolboxItem(false), DesignTimeVisible(false), Designer("Britevan.Windows.Forms.Design.TaskBar.ObjectDesigner")]
+	[DefaultProperty("Text"), Serializable, ToolboxItem(false), DesignTimeVisible(false), Designer("Britevan.Windows.Forms.Design.TaskBar.ObjectDesigner, Britevan.Windows.Forms")]
 	public class Item : Component
 	{
 		private Group parent;
@@ -37,6 +37,11 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 			{
 				par = value;
 			}
+		}
+
+		internal Britevan.Windows.Forms.TaskBar GetParent()
+		{
+			return MyParent;
 		}
 
 		public Item()

@@ -185,7 +185,7 @@ namespace Britevan.Windows.Forms
 				return;
 			}
 			ItemMouseMove(e);
-			foreach (Group group in groups.ToArray())
+			foreach (Group group in groups)
 			{
 				if (group.FindGroupRectangle().Contains(e.X, e.Y))
 				{

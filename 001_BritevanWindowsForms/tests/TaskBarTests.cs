@@ -173,7 +173,7 @@ namespace Britevan.Windows.Forms.Tests
 		}
 
 		[Fact]
-		public void DesignerRoutesButtonDownAndMovesAndClearsHoverOnLeave()
+		public void DesignerRoutesMouseToTheBarAndItsVerbOpensAbout()
 		{
 			DesignSurface surface = new DesignSurface();
 			surface.BeginLoad(typeof(Form));

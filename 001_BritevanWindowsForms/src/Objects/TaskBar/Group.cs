@@ -25,8 +25,6 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 
 		private bool expanded;
 
-		private bool expanding;
-
 		private int animHeight;
 
 		private Rectangle rect;
@@ -154,7 +152,6 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 				if (expanded != value)
 				{
 					expanded = value;
-					expanding = value;
 					animHeight = 0;
 					timer.Enabled = value;
 					if (par != null)
@@ -166,11 +163,11 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 		}
 
 		/// <summary>
-		/// True while the group is animating open.
+		/// True while the group is animating open, that is while its timer runs.
 		/// </summary>
 		public bool IsExpanded()
 		{
-			return expanding;
+			return timer.Enabled;
 		}
 
 		/// <summary>
@@ -187,7 +184,7 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 		/// </summary>
 		public int GetAnimatedHeight()
 		{
-			if (expanding)
+			if (timer.Enabled)
 			{
 				return animHeight;
 			}
@@ -221,7 +218,6 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 			animHeight += 8;
 			if (animHeight >= BodyHeight())
 			{
-				expanding = false;
 				timer.Stop();
 			}
 			if (par != null)

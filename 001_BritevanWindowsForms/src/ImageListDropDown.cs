@@ -52,7 +52,8 @@ namespace Britevan.Windows.Forms
 				System.Drawing.Rectangle rect2 = new System.Drawing.Rectangle(1, 18 * i + 1, 24, 16);
 				System.Windows.Forms.ControlPaint.DrawBorder(e.Graphics, rect2, System.Drawing.Color.Black, System.Windows.Forms.ButtonBorderStyle.Solid);
 				System.Drawing.Font font = new System.Drawing.Font("Arial", 10f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 1);
-				e.Graphics.DrawString(i.ToString(), font, new System.Drawing.SolidBrush(System.Drawing.Color.Black), 30f, 18 * i);
+				e.Graphics.DrawString(i.ToString(), font, System.Drawing.Brushes.Black, 30f, 18 * i);
+				font.Dispose();
 			}
 			// CurImage equal to Count+1 marks the "(None)" row as hot.
 			if (checked(CurImage - 1) == ImageList.Images.Count)
@@ -63,15 +64,19 @@ namespace Britevan.Windows.Forms
 			System.Drawing.Rectangle rect4 = new System.Drawing.Rectangle(1, 18 * ImageList.Images.Count + 1, 24, 16);
 			System.Windows.Forms.ControlPaint.DrawBorder(e.Graphics, rect4, System.Drawing.Color.Black, System.Windows.Forms.ButtonBorderStyle.Solid);
 			System.Drawing.Font font2 = new System.Drawing.Font("Arial", 10f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 1);
-			e.Graphics.DrawString("(None)", font2, new System.Drawing.SolidBrush(System.Drawing.Color.Black), 30f, 18 * ImageList.Images.Count);
+			e.Graphics.DrawString("(None)", font2, System.Drawing.Brushes.Black, 30f, 18 * ImageList.Images.Count);
+			font2.Dispose();
 		}
 
 		protected override void OnMouseMove(System.Windows.Forms.MouseEventArgs e)
 		{
 			System.Windows.Forms.MouseEventArgs mouseEventArgs = e;
 			CurImage = 0;
-			// This assumes ImageList is set. It reads Images.Count without the null check that
-			// OnPaint makes.
+			// Without an image list there are no rows, as OnPaint also finds.
+			if (ImageList == null)
+			{
+				return;
+			}
 			int num = ImageList.Images.Count - 1;
 			for (int i = 0; i <= num; i = checked(i + 1))
 			{
@@ -119,6 +124,10 @@ namespace Britevan.Windows.Forms
 		{
 			System.Windows.Forms.MouseEventArgs mouseEventArgs = e;
 			CurImage = 0;
+			if (ImageList == null)
+			{
+				return;
+			}
 			int num = ImageList.Images.Count - 1;
 			for (int i = 0; i <= num; i = checked(i + 1))
 			{

@@ -202,19 +202,22 @@ namespace Britevan.Windows.Forms
 		protected override void OnPaint(PaintEventArgs e)
 		{
 			Arrange();
-			StringFormat stringFormat = new StringFormat();
-			stringFormat.FormatFlags = StringFormatFlags.NoWrap;
-			stringFormat.Trimming = StringTrimming.EllipsisCharacter;
-			stringFormat.LineAlignment = StringAlignment.Center;
-			foreach (Group group in groups)
+			using (StringFormat stringFormat = new StringFormat())
+			using (SolidBrush headerBack = new SolidBrush(headerBackCol), headerFore = new SolidBrush(headerForeCol), groupBack = new SolidBrush(groupBackCol))
 			{
-				Rectangle rect = group.FindGroupRectangle();
-				e.Graphics.FillRectangle(new SolidBrush(headerBackCol), rect);
-				e.Graphics.DrawString(group.Text, group.Font, new SolidBrush(headerForeCol), new RectangleF(rect.Left + 8, rect.Top, rect.Width - 8, rect.Height), stringFormat);
-				e.Graphics.FillRectangle(new SolidBrush(groupBackCol), rect.Left, rect.Bottom, rect.Width, group.GetAnimatedHeight());
-				foreach (Item item in group.Items)
+				stringFormat.FormatFlags = StringFormatFlags.NoWrap;
+				stringFormat.Trimming = StringTrimming.EllipsisCharacter;
+				stringFormat.LineAlignment = StringAlignment.Center;
+				foreach (Group group in groups)
 				{
-					item.PaintItem(e);
+					Rectangle rect = group.FindGroupRectangle();
+					e.Graphics.FillRectangle(headerBack, rect);
+					e.Graphics.DrawString(group.Text, group.Font, headerFore, new RectangleF(rect.Left + 8, rect.Top, rect.Width - 8, rect.Height), stringFormat);
+					e.Graphics.FillRectangle(groupBack, rect.Left, rect.Bottom, rect.Width, group.GetAnimatedHeight());
+					foreach (Item item in group.Items)
+					{
+						item.PaintItem(e);
+					}
 				}
 			}
 			base.OnPaint(e);

@@ -260,6 +260,9 @@ namespace Britevan.Windows.Forms.Tests
 		[Fact]
 		public void ImageIndexEditorSetsPickedRowOrNoneAndPaintsThePick()
 		{
+			ImageIndexEditor editor = new ImageIndexEditor();
+			Item item = first.Items[0];
+			Assert.Equal(-1, Edit(editor, item, 0, -1));
 			ImageList images = new ImageList();
 			foreach (Color colour in new[] { Color.Red, Color.Lime, Color.Blue })
 			{
@@ -271,8 +274,6 @@ namespace Britevan.Windows.Forms.Tests
 				images.Images.Add(image);
 			}
 			bar.ImageList = images;
-			Item item = first.Items[0];
-			ImageIndexEditor editor = new ImageIndexEditor();
 			Assert.Equal(1, Edit(editor, item, 18 + 5, -1));
 			Assert.Equal(1, item.ImageIndex);
 			Assert.Equal(1, Edit(editor, item, -1, 1));

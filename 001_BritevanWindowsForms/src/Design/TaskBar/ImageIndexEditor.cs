@@ -67,8 +67,9 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 		public override void PaintValue(PaintValueEventArgs e)
 		{
 			Item item = (Item)e.Context.Instance;
-			// Negative indexes mean "no image", so no preview is drawn for them.
-			if (!(e.Value == null) && (int)e.Value >= 0)
+			// Negative indexes mean "no image", so no preview is drawn for them, nor for an index
+			// the bar's image list does not hold.
+			if (!(e.Value == null) && (int)e.Value >= 0 && item.GetParent() != null && item.GetParent().ImageList != null && (int)e.Value < item.GetParent().ImageList.Images.Count)
 			{
 				e.Graphics.DrawImage(item.GetParent().ImageList.Images[(int)e.Value], new System.Drawing.RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height));
 			}

@@ -17,7 +17,7 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 		{
 			Britevan.Windows.Forms.TaskBar member = (Britevan.Windows.Forms.TaskBar)base.Control;
 			// LParam packs the client x in its low word and the client y in its high word.
-			System.Drawing.Point point = new System.Drawing.Point(m.LParam.ToInt32());
+			System.Drawing.Point point = new System.Drawing.Point((int)m.LParam.ToInt64());
 			// The message kind is found by searching the message's ToString text rather than its
 			// Msg code.
 			if (m.ToString().IndexOf("(WM_LBUTTONDOWN)") != -1)

@@ -139,17 +139,24 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 						RectangleF layoutRectangle = new RectangleF(Bounds.Left + 24, Bounds.Top + 4, Bounds.Width - 24, Bounds.Height);
 						if (Hover)
 						{
-							e.Graphics.DrawString(Text, MyGroup.ItemHotFont, new SolidBrush(MyGroup.ItemHotForeColor), layoutRectangle, stringFormat);
+							using (SolidBrush brush = new SolidBrush(MyGroup.ItemHotForeColor))
+							{
+								e.Graphics.DrawString(Text, MyGroup.ItemHotFont, brush, layoutRectangle, stringFormat);
+							}
 						}
 						else
 						{
-							e.Graphics.DrawString(Text, MyGroup.ItemFont, new SolidBrush(MyGroup.ItemForeColor), layoutRectangle, stringFormat);
+							using (SolidBrush brush = new SolidBrush(MyGroup.ItemForeColor))
+							{
+								e.Graphics.DrawString(Text, MyGroup.ItemFont, brush, layoutRectangle, stringFormat);
+							}
 						}
 					}
 				}
 				catch (Exception)
 				{
 				}
+				stringFormat.Dispose();
 			}
 		}
 

@@ -9,9 +9,9 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 	[DefaultProperty("Text"), Serializable, ToolboxItem(false), DesignTimeVisible(false), Designer("Britevan.Windows.Forms.Design.TaskBar.ObjectDesigner, Britevan.Windows.Forms")]
 	public class Item : Component
 	{
-		private Group parent;
+		private Group group;
 
-		private bool lost;
+		private bool pointerOver;
 
 		private string Txt;
 
@@ -25,7 +25,7 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 
 		private bool Hover;
 
-		private Rectangle rectphisicl;
+		private Rectangle rectPhysical;
 
 		internal Britevan.Windows.Forms.TaskBar MyParent
 		{
@@ -47,7 +47,7 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 		public Item()
 		{
 			Txt = "New Item";
-			rectphisicl = new Rectangle(0, 0, 0, 0);
+			rectPhysical = new Rectangle(0, 0, 0, 0);
 			rect = new Rectangle(0, 0, 0, 0);
 			ImgIndex = -1;
 		}
@@ -165,7 +165,7 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 		/// </summary>
 		internal void RaiseClick(MouseEventArgs e)
 		{
-			if (lost && ClickEvent != null)
+			if (pointerOver && ClickEvent != null)
 			{
 				ClickEvent();
 			}
@@ -193,14 +193,14 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 			// Tracks whether the pointer is over the item. Unlike UpdatePress, it never redraws.
 			if (Bounds.Contains(e.X, e.Y))
 			{
-				if (!lost)
+				if (!pointerOver)
 				{
-					lost = true;
+					pointerOver = true;
 				}
 			}
-			else if (lost)
+			else if (pointerOver)
 			{
-				lost = false;
+				pointerOver = false;
 			}
 		}
 
@@ -208,11 +208,11 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 		{
 			get
 			{
-				return rectphisicl;
+				return rectPhysical;
 			}
 			set
 			{
-				rectphisicl = value;
+				rectPhysical = value;
 			}
 		}
 
@@ -220,11 +220,11 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 		{
 			get
 			{
-				return parent;
+				return group;
 			}
 			set
 			{
-				parent = value;
+				group = value;
 			}
 		}
 
@@ -234,7 +234,6 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 		/// </summary>
 		internal void UpdatePress(MouseEventArgs e)
 		{
-			bool flag = true;
 			if (Bounds.Contains(e.X, e.Y))
 			{
 				if (!Hover)
@@ -243,10 +242,10 @@ namespace Britevan.Windows.Forms.Objects.TaskBar
 					MyParent.Redraw();
 				}
 			}
-			else if ((Hover == flag) | (lost == flag))
+			else if (Hover || pointerOver)
 			{
 				Hover = false;
-				lost = false;
+				pointerOver = false;
 				MyParent.Redraw();
 			}
 		}

@@ -1,5 +1,4 @@
 using System;
-using System.Runtime.CompilerServices;
 
 namespace Britevan.Windows.Forms
 {
@@ -37,8 +36,7 @@ namespace Britevan.Windows.Forms
 			// Height is set here, during painting, to fit every image row plus the "(None)" row.
 			// For example, 3 images give 18*3+18 = 72 pixels.
 			base.Height = 18 * ImageList.Images.Count + 18;
-			int num = ImageList.Images.Count - 1;
-			for (int i = 0; i <= num; i = checked(i + 1))
+			for (int i = 0; i < ImageList.Images.Count; i++)
 			{
 				// CurImage counts from 1, so row i is hot when CurImage equals i+1.
 				if (CurImage - 1 == i)
@@ -56,7 +54,7 @@ namespace Britevan.Windows.Forms
 				font.Dispose();
 			}
 			// CurImage equal to Count+1 marks the "(None)" row as hot.
-			if (checked(CurImage - 1) == ImageList.Images.Count)
+			if (CurImage - 1 == ImageList.Images.Count)
 			{
 				System.Drawing.Rectangle rect3 = new System.Drawing.Rectangle(1, 18 * ImageList.Images.Count, base.Width - 2, 18);
 				System.Windows.Forms.ControlPaint.DrawFocusRectangle(e.Graphics, rect3);
@@ -70,26 +68,24 @@ namespace Britevan.Windows.Forms
 
 		protected override void OnMouseMove(System.Windows.Forms.MouseEventArgs e)
 		{
-			System.Windows.Forms.MouseEventArgs mouseEventArgs = e;
 			CurImage = 0;
 			// Without an image list there are no rows, as OnPaint also finds.
 			if (ImageList == null)
 			{
 				return;
 			}
-			int num = ImageList.Images.Count - 1;
-			for (int i = 0; i <= num; i = checked(i + 1))
+			for (int i = 0; i < ImageList.Images.Count; i++)
 			{
 				// Only pixels 1..16 of each row count as a hit, so the top and bottom border
 				// pixels select nothing.
-				if (((mouseEventArgs.Y >= 18 * i + 1)) && ((mouseEventArgs.Y < 18 * i + 17)))
+				if (e.Y >= 18 * i + 1 && e.Y < 18 * i + 17)
 				{
-					CurImage = checked(i + 1);
+					CurImage = i + 1;
 				}
 			}
 			// Everything from the top of the "(None)" row down to the control's bottom counts as
 			// that row.
-			if (((mouseEventArgs.Y >= 18 * ImageList.Images.Count)) && ((mouseEventArgs.Y < base.Height)))
+			if (e.Y >= 18 * ImageList.Images.Count && e.Y < base.Height)
 			{
 				CurImage = ImageList.Images.Count + 1;
 			}
@@ -104,7 +100,7 @@ namespace Britevan.Windows.Forms
 			}
 			set
 			{
-				_SelectedImage = RuntimeHelpers.GetObjectValue(value);
+				_SelectedImage = value;
 			}
 		}
 
@@ -122,16 +118,14 @@ namespace Britevan.Windows.Forms
 
 		protected override void OnMouseDown(System.Windows.Forms.MouseEventArgs e)
 		{
-			System.Windows.Forms.MouseEventArgs mouseEventArgs = e;
 			CurImage = 0;
 			if (ImageList == null)
 			{
 				return;
 			}
-			int num = ImageList.Images.Count - 1;
-			for (int i = 0; i <= num; i = checked(i + 1))
+			for (int i = 0; i < ImageList.Images.Count; i++)
 			{
-				if (((mouseEventArgs.Y >= 18 * i + 1)) && ((mouseEventArgs.Y < 18 * i + 17)))
+				if (e.Y >= 18 * i + 1 && e.Y < 18 * i + 17)
 				{
 					// SelectedImage is updated even with no subscriber. The method returns only
 					// after notifying one, so a click with no subscriber also reaches the "(None)"
@@ -144,7 +138,7 @@ namespace Britevan.Windows.Forms
 					}
 				}
 			}
-			if (((mouseEventArgs.Y >= 18 * ImageList.Images.Count)) && ((mouseEventArgs.Y < base.Height)))
+			if (e.Y >= 18 * ImageList.Images.Count && e.Y < base.Height)
 			{
 				SelectedImage = null;
 				if (ImageSelectedEvent != null)

@@ -12,9 +12,9 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 		{
 			get
 			{
-				DesignerVerb value = new DesignerVerb("About.", OnVerbSelect);
+				DesignerVerb verb = new DesignerVerb("About.", OnVerbSelect);
 				DesignerVerbCollection designerVerbCollection = new DesignerVerbCollection();
-				designerVerbCollection.Add(value);
+				designerVerbCollection.Add(verb);
 				return designerVerbCollection;
 			}
 		}

@@ -15,18 +15,18 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 		/// </summary>
 		protected override void WndProc(ref System.Windows.Forms.Message m)
 		{
-			Britevan.Windows.Forms.TaskBar member = (Britevan.Windows.Forms.TaskBar)base.Control;
+			Britevan.Windows.Forms.TaskBar taskBar = (Britevan.Windows.Forms.TaskBar)base.Control;
 			// LParam packs the client x in its low word and the client y in its high word.
 			System.Drawing.Point point = new System.Drawing.Point((int)m.LParam.ToInt64());
 			// The message kind is found by searching the message's ToString text rather than its
 			// Msg code.
 			if (m.ToString().IndexOf("(WM_LBUTTONDOWN)") != -1)
 			{
-				member.ItemClicked(new System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, point.X, point.Y, 0));
+				taskBar.ItemClicked(new System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, point.X, point.Y, 0));
 			}
-			else if (((m.ToString().IndexOf("(WM_LBUTTONUP)") == -1)) && ((m.ToString().IndexOf("(WM_MOUSEMOVE") != -1)))
+			else if (m.ToString().IndexOf("(WM_LBUTTONUP)") == -1 && m.ToString().IndexOf("(WM_MOUSEMOVE") != -1)
 			{
-				member.ItemMouseMove(new System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, point.X, point.Y, 0));
+				taskBar.ItemMouseMove(new System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, point.X, point.Y, 0));
 				base.WndProc(ref m);
 			}
 			// Every message still reaches the base designer; the mouse-move branch passes the
@@ -38,9 +38,9 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 		{
 			get
 			{
-				DesignerVerb value = new DesignerVerb("About.", OnVerbSelect);
+				DesignerVerb verb = new DesignerVerb("About.", OnVerbSelect);
 				DesignerVerbCollection designerVerbCollection = new DesignerVerbCollection();
-				designerVerbCollection.Add(value);
+				designerVerbCollection.Add(verb);
 				return designerVerbCollection;
 			}
 		}
@@ -51,7 +51,6 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 			// Coordinates (-1,-1) lie outside every item, so all hover states are cleared when the
 			// mouse leaves.
 			taskBar.ItemMouseMove(new System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 0, -1, -1, 0));
-			taskBar = null;
 		}
 
 		private void OnVerbSelect(object sender, EventArgs e)

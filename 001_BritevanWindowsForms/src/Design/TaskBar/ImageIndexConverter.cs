@@ -6,14 +6,14 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 {
 	public class ImageIndexConverter : TypeConverter
 	{
-		public override object ConvertTo(ITypeDescriptorContext context, CultureInfo culture, object Value, Type destinationType)
+		public override object ConvertTo(ITypeDescriptorContext context, CultureInfo culture, object value, Type destinationType)
 		{
-			if (Value == null)
+			if (value == null)
 			{
 				// A null value is shown as "(none)"; any other value uses its ToString text.
 				return "(none)";
 			}
-			return Value.ToString();
+			return value.ToString();
 		}
 	}
 }

@@ -28,7 +28,6 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 					// This assumes the value is a boxed int; any other type throws here.
 					iIndex = (int)value;
 					Item item = (Item)context.Instance;
-					item.GetParent();
 					// If the item has no parent or image list, the drop-down keeps a null list and
 					// paints at height zero.
 					try
@@ -69,9 +68,9 @@ namespace Britevan.Windows.Forms.Design.TaskBar
 			Item item = (Item)e.Context.Instance;
 			// Negative indexes mean "no image", so no preview is drawn for them, nor for an index
 			// the bar's image list does not hold.
-			if (!(e.Value == null) && (int)e.Value >= 0 && item.GetParent() != null && item.GetParent().ImageList != null && (int)e.Value < item.GetParent().ImageList.Images.Count)
+			if (e.Value != null && (int)e.Value >= 0 && item.GetParent() != null && item.GetParent().ImageList != null && (int)e.Value < item.GetParent().ImageList.Images.Count)
 			{
-				e.Graphics.DrawImage(item.GetParent().ImageList.Images[(int)e.Value], new System.Drawing.RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height));
+				e.Graphics.DrawImage(item.GetParent().ImageList.Images[(int)e.Value], e.Bounds);
 			}
 			base.PaintValue(e);
 		}

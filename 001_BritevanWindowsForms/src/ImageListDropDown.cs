@@ -41,14 +41,14 @@ namespace Britevan.Windows.Forms
 				// CurImage counts from 1, so row i is hot when CurImage equals i+1.
 				if (CurImage - 1 == i)
 				{
-					System.Drawing.Rectangle rect = new System.Drawing.Rectangle(1, 18 * i, base.Width - 2, 18);
-					System.Windows.Forms.ControlPaint.DrawFocusRectangle(e.Graphics, rect);
+					System.Drawing.Rectangle hotRow = new System.Drawing.Rectangle(1, 18 * i, base.Width - 2, 18);
+					System.Windows.Forms.ControlPaint.DrawFocusRectangle(e.Graphics, hotRow);
 				}
 				// Each image is drawn 24x16 at y = 18*i+1, leaving one pixel above and below
 				// inside its 18-pixel row.
 				ImageList.Draw(e.Graphics, 1, 18 * i + 1, 24, 16, i);
-				System.Drawing.Rectangle rect2 = new System.Drawing.Rectangle(1, 18 * i + 1, 24, 16);
-				System.Windows.Forms.ControlPaint.DrawBorder(e.Graphics, rect2, System.Drawing.Color.Black, System.Windows.Forms.ButtonBorderStyle.Solid);
+				System.Drawing.Rectangle imageBorder = new System.Drawing.Rectangle(1, 18 * i + 1, 24, 16);
+				System.Windows.Forms.ControlPaint.DrawBorder(e.Graphics, imageBorder, System.Drawing.Color.Black, System.Windows.Forms.ButtonBorderStyle.Solid);
 				System.Drawing.Font font = new System.Drawing.Font("Arial", 10f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 1);
 				e.Graphics.DrawString(i.ToString(), font, System.Drawing.Brushes.Black, 30f, 18 * i);
 				font.Dispose();
@@ -56,14 +56,14 @@ namespace Britevan.Windows.Forms
 			// CurImage equal to Count+1 marks the "(None)" row as hot.
 			if (CurImage - 1 == ImageList.Images.Count)
 			{
-				System.Drawing.Rectangle rect3 = new System.Drawing.Rectangle(1, 18 * ImageList.Images.Count, base.Width - 2, 18);
-				System.Windows.Forms.ControlPaint.DrawFocusRectangle(e.Graphics, rect3);
+				System.Drawing.Rectangle noneRow = new System.Drawing.Rectangle(1, 18 * ImageList.Images.Count, base.Width - 2, 18);
+				System.Windows.Forms.ControlPaint.DrawFocusRectangle(e.Graphics, noneRow);
 			}
-			System.Drawing.Rectangle rect4 = new System.Drawing.Rectangle(1, 18 * ImageList.Images.Count + 1, 24, 16);
-			System.Windows.Forms.ControlPaint.DrawBorder(e.Graphics, rect4, System.Drawing.Color.Black, System.Windows.Forms.ButtonBorderStyle.Solid);
-			System.Drawing.Font font2 = new System.Drawing.Font("Arial", 10f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 1);
-			e.Graphics.DrawString("(None)", font2, System.Drawing.Brushes.Black, 30f, 18 * ImageList.Images.Count);
-			font2.Dispose();
+			System.Drawing.Rectangle noneBorder = new System.Drawing.Rectangle(1, 18 * ImageList.Images.Count + 1, 24, 16);
+			System.Windows.Forms.ControlPaint.DrawBorder(e.Graphics, noneBorder, System.Drawing.Color.Black, System.Windows.Forms.ButtonBorderStyle.Solid);
+			System.Drawing.Font noneFont = new System.Drawing.Font("Arial", 10f, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 1);
+			e.Graphics.DrawString("(None)", noneFont, System.Drawing.Brushes.Black, 30f, 18 * ImageList.Images.Count);
+			noneFont.Dispose();
 		}
 
 		protected override void OnMouseMove(System.Windows.Forms.MouseEventArgs e)
